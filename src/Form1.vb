@@ -1,0 +1,55 @@
+Imports Ionic.Zip
+Imports System.Net
+Public Class Form1
+    Dim exepath As String = My.Application.Info.DirectoryPath & "\Batch Image Converter.exe"
+    Dim txtpath As String = My.Application.Info.DirectoryPath & "\Version.txt"
+    Dim zippath As String = My.Application.Info.DirectoryPath & "\Update.zip"
+    Dim zipurl As String = "https://downloads.example/Update.zip"
+    Dim txturl As String = "https://downloads.example/Version.txt"
+    Private WithEvents dwntxt As New Net.WebClient
+    Private WithEvents dwnzip As New Net.WebClient
+
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        dwntxt.DownloadFileAsync(New Uri(txturl), txtpath)
+        Label1.Text = GetFileVersionInfo(exepath).Major.ToString & "." & GetFileVersionInfo(exepath).MajorRevision.ToString
+    End Sub
+    Private Sub dwntxt_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles dwntxt.DownloadFileCompleted
+        Dim remoteVersion As Version = Nothing
+        If Not Version.TryParse(System.IO.File.ReadAllText(txtpath).Trim(), remoteVersion) Then remoteVersion = New Version(0, 0)
+        If remoteVersion <= GetFileVersionInfo(exepath) Then
+            Label3.Text = "Update Available: No"
+            Label2.Text = "None"
+            Button1.Enabled = False
+        End If
+        If remoteVersion > GetFileVersionInfo(exepath) Then
+            Label3.Text = "Update Available: Yes"
+            Label2.Text = System.IO.File.ReadAllText(txtpath)
+            Button1.Enabled = True
+        End If
+    End Sub
+
+    Private Function GetFileVersionInfo(ByVal filename As String) As Version
+        Return Version.Parse(FileVersionInfo.GetVersionInfo(filename).FileVersion)
+    End Function
+
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        dwnzip.DownloadFileAsync(New Uri(zipurl), zippath)
+    End Sub
+
+    Private Sub dwnzip_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles dwnzip.DownloadFileCompleted
+        Using zip As ZipFile = ZipFile.Read(zippath)
+            Dim baseDir As String = System.IO.Path.GetFullPath(System.IO.Directory.GetCurrentDirectory())
+            If Not baseDir.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()) Then baseDir &= System.IO.Path.DirectorySeparatorChar
+            For Each entry As ZipEntry In zip
+                Dim target As String = System.IO.Path.GetFullPath(System.IO.Path.Combine(baseDir, entry.FileName))
+                If Not target.StartsWith(baseDir, StringComparison.OrdinalIgnoreCase) Then Continue For
+                entry.Extract(ExtractExistingFileAction.OverwriteSilently)
+            Next
+        End Using
+        MsgBox("Batch Image Converter Updated")
+        Label3.Text = "Update Available: No"
+        Label2.Text = "None"
+        Button1.Enabled = False
+        System.IO.File.Delete(txtpath)
+    End Sub
+End Class
