@@ -11,7 +11,7 @@ Public Class Form1
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         dwntxt.DownloadFileAsync(New Uri(txturl), txtpath)
-        Label1.Text = GetFileVersionInfo(exepath).Major.ToString & "." & GetFileVersionInfo(exepath).MajorRevision.ToString
+        Label1.Text = GetFileVersionInfo(exepath).Major.ToString & "." & GetFileVersionInfo(exepath).Minor.ToString
     End Sub
     Private Sub dwntxt_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles dwntxt.DownloadFileCompleted
         Dim remoteVersion As Version = Nothing
