@@ -4,8 +4,8 @@ Public Class Form1
     Dim exepath As String = My.Application.Info.DirectoryPath & "\Batch Image Converter.exe"
     Dim txtpath As String = My.Application.Info.DirectoryPath & "\Version.txt"
     Dim zippath As String = My.Application.Info.DirectoryPath & "\Update.zip"
-    Dim zipurl As String = "https://downloads.example/Update.zip"
-    Dim txturl As String = "https://downloads.example/Version.txt"
+    Dim zipurl As String = My.Settings.DownloadUrl & "Update.zip"
+    Dim txturl As String = My.Settings.DownloadUrl & "Version.txt"
     Private WithEvents dwntxt As New Net.WebClient
     Private WithEvents dwnzip As New Net.WebClient
 
