@@ -14,6 +14,10 @@ Public Class Form1
         Label1.Text = GetFileVersionInfo(exepath).Major.ToString & "." & GetFileVersionInfo(exepath).Minor.ToString
     End Sub
     Private Sub dwntxt_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles dwntxt.DownloadFileCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
+            Return
+        End If
         Dim remoteVersion As Version = Nothing
         If Not Version.TryParse(System.IO.File.ReadAllText(txtpath).Trim(), remoteVersion) Then remoteVersion = New Version(0, 0)
         If remoteVersion <= GetFileVersionInfo(exepath) Then
@@ -33,17 +37,21 @@ Public Class Form1
     End Function
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        dwnzip.DownloadFileAsync(New Uri(zipurl), zippath)
+        If Not dwnzip.IsBusy Then dwnzip.DownloadFileAsync(New Uri(zipurl), zippath)
     End Sub
 
     Private Sub dwnzip_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles dwnzip.DownloadFileCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
+            Return
+        End If
         Using zip As ZipFile = ZipFile.Read(zippath)
-            Dim baseDir As String = System.IO.Path.GetFullPath(System.IO.Directory.GetCurrentDirectory())
+            Dim baseDir As String = System.IO.Path.GetFullPath(My.Application.Info.DirectoryPath)
             If Not baseDir.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()) Then baseDir &= System.IO.Path.DirectorySeparatorChar
             For Each entry As ZipEntry In zip
                 Dim target As String = System.IO.Path.GetFullPath(System.IO.Path.Combine(baseDir, entry.FileName))
                 If Not target.StartsWith(baseDir, StringComparison.OrdinalIgnoreCase) Then Continue For
-                entry.Extract(ExtractExistingFileAction.OverwriteSilently)
+                entry.Extract(baseDir, ExtractExistingFileAction.OverwriteSilently)
             Next
         End Using
         MsgBox("Batch Image Converter Updated")

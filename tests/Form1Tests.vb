@@ -7,15 +7,26 @@ Public Class Form1Tests
     Implements IDisposable
     Private ReadOnly served As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
 
-    ' Serves Version.txt (and Update.zip when given) from a file:// DownloadUrl, then opens Form1 as the program does.
+    Private messages As Integer
+
+    ' Serves Version.txt (when given) and Update.zip (when given) from a file:// DownloadUrl, then opens Form1
+    ' as the program does; message boxes are counted and closed.
     Private Function Open(version As String, Optional zip As ZipFile = Nothing) As Updater.Form1
         Directory.CreateDirectory(served)
-        File.WriteAllText(Path.Combine(served, "Version.txt"), version)
+        If version IsNot Nothing Then File.WriteAllText(Path.Combine(served, "Version.txt"), version)
         If zip IsNot Nothing Then zip.Save(Path.Combine(served, "Update.zip"))
         Updater.My.MySettings.Default("DownloadUrl") = New Uri(served).AbsoluteUri & "/"
         Dim form As New Updater.Form1()
+        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler closer.Tick, Sub()
+                                    For Each message As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot form).ToArray()
+                                        message.Close()
+                                        messages += 1
+                                    Next
+                                End Sub
+        AddHandler form.Disposed, Sub() closer.Dispose()
         form.Show()
-        PumpUntil(Function() form.Label3.Text <> "Update Available: ")
+        PumpUntil(Function() form.Label3.Text <> "Update Available: " OrElse messages > 0)
         Return form
     End Function
 
@@ -51,29 +62,52 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub DownloadUnpacksUpdateIntoCurrentFolder()
+    Public Sub VersionDownloadFailureIsShownNotCompared()
+        Using form = Open(Nothing)
+            Assert.True(messages > 0)
+            Assert.Equal("Update Available: ", form.Label3.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DownloadUnpacksUpdateIntoProgramFolder()
+        Dim folder As String = Updater.My.Application.Info.DirectoryPath
+        Dim exe As String = Path.Combine(folder, "Batch Image Converter.exe")
+        Dim original As Byte() = File.ReadAllBytes(exe)
         Dim work As String = Path.Combine(served, "work")
         Directory.CreateDirectory(work)
-        File.WriteAllText(Path.Combine(work, "Batch Image Converter.exe"), "old")
         Dim zip As New ZipFile()
         zip.AddEntry("Batch Image Converter.exe", "new")
         zip.AddEntry("../outside.txt", "escaped")
         Dim before As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = work
         Try
-            Using form = Open("1.2.0.0", zip), closer As New Timer With {.Interval = 100, .Enabled = True}
-                AddHandler closer.Tick, Sub() Array.ForEach(Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot form).ToArray(), Sub(f) f.Close())
+            Using form = Open("1.2.0.0", zip)
+                form.Button1.PerformClick()
                 form.Button1.PerformClick()
                 PumpUntil(Function() form.Label3.Text = "Update Available: No")
-                Assert.Equal("new", File.ReadAllText(Path.Combine(work, "Batch Image Converter.exe")))
-                Assert.False(File.Exists(Path.Combine(served, "outside.txt")))
-                Assert.Single(Directory.GetFiles(work))
+                Assert.Equal("new", File.ReadAllText(exe))
+                Assert.False(File.Exists(Path.Combine(folder, "outside.txt")))
+                Assert.False(File.Exists(Path.Combine(folder, "..", "outside.txt")))
+                Assert.Empty(Directory.GetFiles(work))
                 Assert.Equal("None", form.Label2.Text)
                 Assert.False(form.Button1.Enabled)
-                Assert.False(File.Exists(Path.Combine(Updater.My.Application.Info.DirectoryPath, "Version.txt")))
+                Assert.False(File.Exists(Path.Combine(folder, "Version.txt")))
             End Using
         Finally
             Environment.CurrentDirectory = before
+            File.WriteAllBytes(exe, original)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub UpdateDownloadFailureIsShownNotUnpacked()
+        Using form = Open("1.2.0.0")
+            form.Button1.PerformClick()
+            PumpUntil(Function() messages > 0)
+            Assert.True(messages > 0)
+            Assert.Equal("Update Available: Yes", form.Label3.Text)
+            Assert.True(form.Button1.Enabled)
+        End Using
     End Sub
 End Class
